@@ -19,9 +19,6 @@ Module Ui
     Public Sub Reset()
         File.Delete(IniPath)
         File.Delete(DataPath)
-        For Each l_list In {g_aCheckCycle, g_aCheckCycleUnit, g_aAutoAdd, g_aAutoDelete, g_aApplication}
-            l_list.Clear()
-        Next
         Messages.Clear()
         Shown.Clear()
         MsgAnswer = DialogResult.Yes
@@ -45,6 +42,10 @@ Module Ui
         If Not File.Exists(IniPath) Then
             File.WriteAllText(IniPath, "[Setting]" + vbLf + "DefaultBackupFolder=" + Work + vbLf + Settings)
         End If
+        ' 新しいプロセスと同じく、リストは空から始まる
+        For Each l_list In {g_aCheckCycle, g_aCheckCycleUnit, g_aAutoAdd, g_aAutoDelete, g_aApplication}
+            l_list.Clear()
+        Next
         Dim l_form As New frmMain
         l_form.Show()
         Pump()
@@ -68,9 +69,28 @@ Module Ui
         Return l_path
     End Function
 
+    ''' <summary>
+    ''' パスをリストにドロップする
+    ''' </summary>
+    Public Sub Drop(Main As frmMain, ItemPath As String)
+        Dim l_data As New DataObject(DataFormats.FileDrop, New String() {ItemPath})
+        Main.GetType.GetMethod("lstItem_DragDrop", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Main, {Main.lstItem, New DragEventArgs(l_data, 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)})
+        Pump()
+    End Sub
+
+    ''' <summary>
+    ''' バックアップ先フォルダの中のファイル名(並べたもの)
+    ''' </summary>
+    Public Function Copies(Folder As String) As String()
+        If Not Directory.Exists(Folder) Then Return {}
+        Return Directory.GetFiles(Folder).Select(Function(p) Path.GetFileName(p)).OrderBy(Function(n) n).ToArray()
+    End Function
+
     Private Sub m_Timer_Tick(sender As Object, e As EventArgs) Handles m_Timer.Tick
         For Each l_form As Form In Application.OpenForms.Cast(Of Form).ToList()
             If Not l_form.Modal OrElse Not m_Handled.Add(l_form) Then Continue For
+            ' 閉じたダイアログは、同じものがまた開いたときにも答える
+            AddHandler l_form.VisibleChanged, Sub(f, a) If Not f.Visible Then m_Handled.Remove(f)
             If l_form.GetType.Name = "MessageBoxForm" Then
                 Messages.Add(l_form.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(l_form))
                 l_form.DialogResult = MsgAnswer
