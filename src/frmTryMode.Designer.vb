@@ -59,6 +59,7 @@ Partial Class frmTryMode
         '
         'btnReg
         '
+        Me.btnReg.Enabled = False
         Me.btnReg.Location = New System.Drawing.Point(442, 137)
         Me.btnReg.Name = "btnReg"
         Me.btnReg.Size = New System.Drawing.Size(82, 31)

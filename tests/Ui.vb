@@ -96,7 +96,8 @@ Module Ui
                 l_form.DialogResult = MsgAnswer
             ElseIf m_Handlers.ContainsKey(l_form.GetType) Then
                 Shown.Add(l_form.Name)
-                m_Handlers(l_form.GetType)(l_form)
+                ' タイマーの外で答えるので、答えの中で開いたメッセージにも答えられる
+                l_form.BeginInvoke(m_Handlers(l_form.GetType), l_form)
             Else
                 Messages.Add("答えのないダイアログ: " + l_form.Text)
                 l_form.Close()
