@@ -615,7 +615,8 @@ Public Class frmMain
     End Sub
     Sub OpenBackupFolder()
         If lstItem.SelectedItems.Count = 1 Then
-            System.Diagnostics.Process.Start("explorer.exe", lstItem.SelectedItems(0).SubItems(1).Text)
+            ' 保存場所には "\" が入るため、引数を分ける Mono でも崩れないよう引用符で囲む
+            System.Diagnostics.Process.Start("explorer.exe", """" + lstItem.SelectedItems(0).SubItems(1).Text + """")
         End If
     End Sub
     Private Sub バックアップフォルダを開くToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles バックアップフォルダを開くToolStripMenuItem.Click

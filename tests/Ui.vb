@@ -5,6 +5,7 @@ Module Ui
     Public ReadOnly ExeDir As String = Path.GetDirectoryName(GetType(frmMain).Assembly.Location)
     Public ReadOnly IniPath As String = Path.Combine(ExeDir, "part.ini")
     Public ReadOnly DataPath As String = Path.Combine(ExeDir, "part.dat")
+    Public ReadOnly ExplorerLog As String = Path.Combine(ExeDir, "../../../../stubs/bin/explorer.log")
     Public Work As String                                   ' テストごとの作業フォルダ
     Public Messages As New List(Of String)                  ' 出たメッセージ
     Public Shown As New List(Of String)                     ' 開いたダイアログの名前
@@ -19,6 +20,7 @@ Module Ui
     Public Sub Reset()
         File.Delete(IniPath)
         File.Delete(DataPath)
+        File.Delete(ExplorerLog)
         Messages.Clear()
         Shown.Clear()
         MsgAnswer = DialogResult.Yes
@@ -84,6 +86,22 @@ Module Ui
     Public Function Copies(Folder As String) As String()
         If Not Directory.Exists(Folder) Then Return {}
         Return Directory.GetFiles(Folder).Select(Function(p) Path.GetFileName(p)).OrderBy(Function(n) n).ToArray()
+    End Function
+
+    ''' <summary>
+    ''' エクスプローラーの代わり (stubs/explorer.exe) が表示したもの。出るまで待つ。
+    ''' </summary>
+    Public Function Explorer() As String
+        For i = 1 To 100
+            If File.Exists(ExplorerLog) Then
+                Threading.Thread.Sleep(200)
+                Explorer = File.ReadAllText(ExplorerLog)
+                File.Delete(ExplorerLog)
+                Return Explorer
+            End If
+            Threading.Thread.Sleep(100)
+        Next
+        Return ""
     End Function
 
     Private Sub m_Timer_Tick(sender As Object, e As EventArgs) Handles m_Timer.Tick
