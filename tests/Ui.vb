@@ -107,6 +107,8 @@ Module Ui
     Private Sub m_Timer_Tick(sender As Object, e As EventArgs) Handles m_Timer.Tick
         For Each l_form As Form In Application.OpenForms.Cast(Of Form).ToList()
             If Not l_form.Modal OrElse Not m_Handled.Add(l_form) Then Continue For
+            ' 閉じただけのダイアログを終了時の後始末で破棄すると、Mono は GDI+ のエラーで止まる
+            GC.SuppressFinalize(l_form)
             ' 閉じたダイアログは、同じものがまた開いたときにも答える
             AddHandler l_form.VisibleChanged, Sub(f, a) If Not f.Visible Then m_Handled.Remove(f)
             If l_form.GetType.Name = "MessageBoxForm" Then
