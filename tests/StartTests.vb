@@ -78,6 +78,23 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub SecondCopyStartedAsTheReadmeSaysEndsByItself()
+        Ui.Reset()
+        File.WriteAllText(IniPath, "[Setting]" + vbLf + "DefaultBackupFolder=" + Work + vbLf)
+        ' README の起動のとおり、ビルドが置いた名前付きの Mono で動かす
+        Dim l_first As Diagnostics.Process = Diagnostics.Process.Start(Path.Combine(ExeDir, "part"), Path.Combine(ExeDir, "part.exe"))
+        Threading.Thread.Sleep(3000)
+        Dim l_second As Diagnostics.Process = Diagnostics.Process.Start(Path.Combine(ExeDir, "part"), Path.Combine(ExeDir, "part.exe"))
+        Dim l_ended As Boolean = l_second.WaitForExit(20000)
+        Dim l_firstRuns As Boolean = Not l_first.HasExited
+        If Not l_ended Then l_second.Kill()
+        l_first.Kill()
+        Assert.True(l_ended)
+        Assert.Equal(0, l_second.ExitCode)
+        Assert.True(l_firstRuns)
+    End Sub
+
+    <Fact>
     Public Sub DefaultSettingsRefuseAMissingFolderThenStoreWriteAndApply()
         Ui.Reset()
         Dim l_state As New List(Of Object)
