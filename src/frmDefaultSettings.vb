@@ -53,6 +53,8 @@ Public Class frmDefaultSettings
         cboDoubleClick.Text = g_sDoubleClick
         chkExcel.Checked = g_bBackupExcel
         chkAutoDeleteExcel.Checked = g_bAutoDeleteExcel
+        ' チェックが変わらないと CheckedChanged が起きないため、削除の欄をここでも合わせる
+        chkExcel_CheckedChanged(chkExcel, EventArgs.Empty)
         txtLoopWait.Text = g_nLoopCycle
         chkOpenSettingDlg.Checked = g_bOpenSettingDlg
 
@@ -165,6 +167,9 @@ Public Class frmDefaultSettings
                 bBack = True
             End If
 
+            ' 小数や指数の形も数値だが、整数に直すと丸められるかあふれるため戻す
+            If txtTime.Text Like "*[!0-9]*" Then bBack = True
+
         End If
 
         If bBack = True Then
@@ -191,6 +196,8 @@ Public Class frmDefaultSettings
                 bBack = True
             End If
 
+            If txtNum.Text Like "*[!0-9]*" Then bBack = True
+
         End If
 
         If bBack = True Then
@@ -208,13 +215,16 @@ Public Class frmDefaultSettings
         If IsNumeric(txtLoopWait.Text) = True Then
             bBack = False
 
-            If txtLoopWait.Text < 0 Then
+            ' 0秒はタイマーが受け付けず、設定したとたんに落ちるため戻す
+            If txtLoopWait.Text <= 0 Then
                 bBack = True
             End If
 
             If InStr(txtLoopWait.Text, "-") > 0 Then
                 bBack = True
             End If
+
+            If txtLoopWait.Text Like "*[!0-9]*" Then bBack = True
 
         End If
 

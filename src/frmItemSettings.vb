@@ -58,8 +58,8 @@ Public Class frmItemSettings
     Private Sub btnSet_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSet.Click
         ' 確定ボタン（設定）
         m_BackupFolder = txtFolder.Text
-        ' Text converts to Integer implicitly. TextChanged keeps it numeric, and MaxLength caps it
-        ' at four characters.
+        ' Text converts to Integer implicitly. TextChanged keeps it to digits only, and MaxLength
+        ' caps it at four characters.
         m_CheckCycle = txtTime.Text
         m_CheckCycleUnit = cboTime.Text
         m_BackupGen = txtNum.Text
@@ -95,6 +95,8 @@ Public Class frmItemSettings
             If InStr(txtTime.Text, "-") > 0 Then
                 bReturn = True
             End If
+            ' 小数や指数の形も数値だが、整数に直すと丸められるかあふれるため戻す
+            If txtTime.Text Like "*[!0-9]*" Then bReturn = True
         End If
         If bReturn Then
             txtTime.Text = m_sPreTime
@@ -124,6 +126,7 @@ Public Class frmItemSettings
             If InStr(txtNum.Text, "-") > 0 Then
                 bReturn = True
             End If
+            If txtNum.Text Like "*[!0-9]*" Then bReturn = True
         End If
         If bReturn Then
             txtNum.Text = m_sPreNum

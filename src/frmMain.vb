@@ -5,9 +5,11 @@ Imports System.Text
 Public Class frmMain
     Dim m_bInit As Boolean
     Dim imageList1 As New ImageList()
+    Dim m_aRefused As New ArrayList     ' 登録されているフォルダに含まれるため、追加を断られたパス
     Const SHGFI_ICON As Integer = &H100,
         SHGFI_LARGEICON As Integer = &H0,
         SHGFI_SMALLICON As Integer = &H1
+    Private Declare Function DestroyIcon Lib "user32.dll" (ByVal hIcon As IntPtr) As Boolean
     Private Declare Function SHGetFileInfo Lib "shell32.dll" Alias "SHGetFileInfo" (ByVal pszPath As String, ByVal dwFileAttributes As Integer, ByRef psfi As SHFILEINFO, ByVal cbFileInfo As Integer, ByVal uFlags As Integer) As IntPtr
     ''' <summary>
     ''' The layout must match the shell's SHFILEINFO. The fixed string sizes fill its fixed-length
@@ -108,6 +110,7 @@ Public Class frmMain
         If Diagnostics.Process.GetProcessesByName(
             Diagnostics.Process.GetCurrentProcess.ProcessName).Length > 1 Then
             Me.Close()
+            Exit Sub
         End If
 
         'iniパス決定
@@ -269,6 +272,8 @@ Public Class frmMain
                                 l_icoAppIcon = System.Drawing.Icon.FromHandle(l_fInfo.hIcon)
                                 'imageList1にアイコンを登録
                                 imageList1.Images.Add(l_sExt, l_icoAppIcon)
+                                ' ImageList は絵を写すため、シェルが渡したハンドルはここで破棄する
+                                DestroyIcon(l_fInfo.hIcon)
                             End If
                         End If
                         'ListViewに登録したアイコンを設定
@@ -461,8 +466,11 @@ Public Class frmMain
                 Exit Sub
             End If
             If IsChild(ItemPath) Then
+                ' 開いている文書で一度断られたものは、タイマーのたびに聞き直さない
+                If AutoAdd And m_aRefused.Contains(ItemPath) Then Exit Sub
                 If MsgBox(ItemPath + vbNewLine + "は既に登録されているフォルダに含まれています。" + vbNewLine +
                           "このままリストに追加してよろしいですか？", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.No Then
+                    m_aRefused.Add(ItemPath)
                     Exit Sub
                 End If
             End If
@@ -479,6 +487,8 @@ Public Class frmMain
                 l_BackupFolder = l_BackupFolder + "\"
             End If
             l_BackupFolder += IO.Path.GetFileName(ItemPath)
+            ' 同じ名前のファイル(保存場所にある対象そのものなど)があるとフォルダを作れないため、(2)を付ける
+            If IO.File.Exists(l_BackupFolder) Then l_BackupFolder += "(2)"
             CheckBackupFolder(l_BackupFolder)
             If g_bOpenSettingDlg Then
                 frmItemSettings.m_Title = ItemPath + " の設定"
@@ -512,6 +522,8 @@ Public Class frmMain
                     l_icoAppIcon = System.Drawing.Icon.FromHandle(l_fInfo.hIcon)
                     'imageList1にアイコンを登録
                     imageList1.Images.Add(l_sExt, l_icoAppIcon)
+                    ' ImageList は絵を写すため、シェルが渡したハンドルはここで破棄する
+                    DestroyIcon(l_fInfo.hIcon)
                 End If
             End If
             'ListViewに登録したアイコンを設定
@@ -676,7 +688,8 @@ Public Class frmMain
                     Err.Clear()
                 Else
                     For Each objWorkbook In objExcel.Workbooks
-                        If Not IsExistItemInList(objWorkbook.FullName) Then
+                        ' 保存していない新しい文書は FullName がパスでないため、追加しない
+                        If Not IsExistItemInList(objWorkbook.FullName) And IO.File.Exists(objWorkbook.FullName) Then
                             ' The trial limit is checked here as well, so an open document does
                             ' not raise the limit message in AddBackupItem on every tick.
                             If Not (g_bTryMode And lstItem.Items.Count >= 1) Then
@@ -700,7 +713,7 @@ Public Class frmMain
                     Err.Clear()
                 Else
                     For Each objDocument In objWord.Documents
-                        If Not IsExistItemInList(objDocument.FullName) Then
+                        If Not IsExistItemInList(objDocument.FullName) And IO.File.Exists(objDocument.FullName) Then
                             If Not (g_bTryMode And lstItem.Items.Count >= 1) Then
                                 AddBackupItem(objDocument.FullName, True, g_bAutoDeleteExcel, "Word")
                             End If
@@ -718,7 +731,7 @@ Public Class frmMain
                     Err.Clear()
                 Else
                     For Each objPresentations In objPpt.Presentations
-                        If Not IsExistItemInList(objPresentations.FullName) Then
+                        If Not IsExistItemInList(objPresentations.FullName) And IO.File.Exists(objPresentations.FullName) Then
                             If Not (g_bTryMode And lstItem.Items.Count >= 1) Then
                                 AddBackupItem(objPresentations.FullName, True, g_bAutoDeleteExcel, "PowerPoint")
                             End If
@@ -851,10 +864,16 @@ Public Class frmMain
         Dim BackupGen As Integer = CInt(lstItem.Items(Index).SubItems(3).Text)
         Cursor = Cursors.WaitCursor
         If g_aApplication(Index) = "Folder" Then
-            If Not IO.Directory.Exists(SourceFilePath) Then Exit Sub
+            If Not IO.Directory.Exists(SourceFilePath) Then
+                Cursor = Cursors.Default
+                Exit Sub
+            End If
             BackUpFolderItem(SourceFilePath, BackupFolder, BackupGen)
         Else
-            If Not IO.File.Exists(SourceFilePath) Then Exit Sub
+            If Not IO.File.Exists(SourceFilePath) Then
+                Cursor = Cursors.Default
+                Exit Sub
+            End If
             BackupFile(SourceFilePath, BackupFolder, BackupGen)
         End If
 
@@ -1003,6 +1022,8 @@ ERROR_EXIT:
                 l_BackupFolder = l_BackupFolder + "\"
             End If
             l_BackupFolder += IO.Path.GetFileName(FolderPath)
+            ' 追加するフォルダそのものにはバックアップできないため、(2)を付ける
+            If String.Equals(l_BackupFolder.Replace("/", "\"), FolderPath.Replace("/", "\"), StringComparison.OrdinalIgnoreCase) Then l_BackupFolder += "(2)"
             CheckBackupFolder(l_BackupFolder)
             If g_bOpenSettingDlg Then
                 frmItemSettings.m_Title = FolderPath + " の設定"
@@ -1018,6 +1039,11 @@ ERROR_EXIT:
                     l_sCheckCycleUnit = frmItemSettings.m_CheckCycleUnit
                     l_nBackupGen = frmItemSettings.m_BackupGen
                 End If
+            End If
+            ' バックアップ先が追加するフォルダの中にあると、バックアップが自分の出力をたどり続ける
+            If (l_BackupFolder.Replace("/", "\").TrimEnd("\"c) + "\").StartsWith(FolderPath.Replace("/", "\").TrimEnd("\"c) + "\", StringComparison.OrdinalIgnoreCase) Then
+                MsgBox(FolderPath + vbNewLine + "の中にバックアップファイル保存場所があるため、リストに追加できません", MsgBoxStyle.Exclamation)
+                Exit Sub
             End If
             Dim l_sExt As String
             Dim l_nIcon As IntPtr
@@ -1038,6 +1064,8 @@ ERROR_EXIT:
                     l_icoAppIcon = System.Drawing.Icon.FromHandle(l_fInfo.hIcon)
                     'imageList1にアイコンを登録
                     imageList1.Images.Add(l_sExt, l_icoAppIcon)
+                    ' ImageList は絵を写すため、シェルが渡したハンドルはここで破棄する
+                    DestroyIcon(l_fInfo.hIcon)
                 End If
             End If
             'ListViewに登録したアイコンを設定

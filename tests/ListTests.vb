@@ -54,6 +54,26 @@ Public Class ListTests
     End Sub
 
     <Fact>
+    Public Sub BackupFolderIsNeverTheAddedPathNorInsideIt()
+        Ui.Reset()
+        Dim l_main As frmMain = Start()
+        ' 保存場所にあるファイルと、保存場所のすぐ下のフォルダには (2) が付く
+        For Each l_path In {MakeFile("a.txt", "a", 30), Path.GetDirectoryName(MakeFile("docs/c.txt", "c", 30))}
+            Drop(l_main, l_path)
+            Assert.Equal(l_path.Replace(Work + "/", Work + "\") + "(2)", l_main.lstItem.Items(0).SubItems(1).Text)
+            l_main.lstItem.Items(0).Selected = True
+            l_main.DeleteItem(False)
+        Next
+        Assert.Single(Copies(Work + "/a.txt(2)"))
+        Assert.Single(Copies(Work + "/docs(2)/c.txt"))
+        ' 保存場所そのものは追加しない
+        Drop(l_main, Work)
+        Assert.Equal(0, l_main.lstItem.Items.Count)
+        Assert.Equal({Work + vbNewLine + "の中にバックアップファイル保存場所があるため、リストに追加できません"}, Messages)
+        l_main.Close()
+    End Sub
+
+    <Fact>
     Public Sub DroppedFolderIsMirroredWithAFolderOfGenerationsPerFile()
         Ui.Reset()
         MakeFile("src/docs/sub/b.txt", "b", 30)

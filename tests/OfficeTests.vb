@@ -16,7 +16,8 @@ Public Class OfficeTests
             Ui.Reset()
             CloseAll()
             Dim l_first As String = MakeFile("src/a.doc", "a", 30)
-            OpenIn(l_prog + ".Application", l_first, MakeFile("src/b.doc", "b"))
+            ' 保存していない新しい文書 (Book1) はパスでないので追加されない
+            OpenIn(l_prog + ".Application", "Book1", l_first, MakeFile("src/b.doc", "b"))
             Dim l_main As frmMain = Start()
             Assert.True(g_bExcelInstalled And g_bWordInstalled And g_bPowerpointInstalled)
             ' 試用版では1件目だけ

@@ -72,9 +72,13 @@ Public Class StartTests
         Diagnostics.Process.Start("chmod", "+x " + l_other).WaitForExit()
         Dim l_process As Diagnostics.Process = Diagnostics.Process.Start(l_other, "30")
         Threading.Thread.Sleep(300)
+        ' リストの読み込みもバックアップもしない
+        File.WriteAllText(DataPath, MakeFile("a.txt", "a") + vbTab + Work + "\b" + vbTab + "15" + vbTab + "分" + vbTab + "2" + vbTab + "False" + vbTab + "False" + vbTab + vbCrLf)
         Dim l_main As frmMain = Start()
         l_process.Kill()
         Assert.False(l_main.Visible)
+        Assert.Equal(0, l_main.lstItem.Items.Count)
+        Assert.Empty(Copies(Work + "/b"))
     End Sub
 
     <Fact>
@@ -103,6 +107,7 @@ Public Class StartTests
                                           f.txtTime.Text = "30"
                                           f.txtTime.Text = "x"
                                           f.txtLoopWait.Text = "5"
+                                          f.txtLoopWait.Text = "0"
                                           f.cboTime.Text = "時間"
                                           f.chkExcel.Checked = False
                                           l_state.AddRange({f.txtTime.Text, f.chkAutoDeleteExcel.Checked, f.chkAutoDeleteExcel.Enabled})
