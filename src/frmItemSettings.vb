@@ -40,7 +40,7 @@ Public Class frmItemSettings
         End With
     End Sub
 
-    Private Sub frmDefaultSettings_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmItemSettings_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
         ' 初期化
         m_Changed = False
         ' タイトル
