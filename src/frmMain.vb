@@ -362,9 +362,8 @@ Public Class frmMain
             Exit Sub
         End If
         Dim l_Index As Integer = lstItem.SelectedItems(0).Index
-        ' 6 equals MsgBoxResult.Yes, so with ShowMessage False the entry is removed without
-        ' asking.
-        Dim l_nResult As Integer = 6
+        ' With ShowMessage False the entry is removed without asking.
+        Dim l_nResult As Integer = MsgBoxResult.Yes
         If ShowMessage Then
             l_nResult = MsgBox(lstItem.SelectedItems(0).Text + " を" + vbNewLine +
                                "バックアップ対象ファイルのリストから削除してよろしいですか？",
