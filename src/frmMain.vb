@@ -907,7 +907,6 @@ ERROR_EXIT:
     ''' when the file has changed.
     ''' </summary>
     Sub BackupFile(FilePath As String, BackupFolder As String, BackupGen As Integer)
-        Dim bFound As Boolean = False
         Dim nLastModDate As DateTime
         Dim fname As String, fext As String
         Dim saveFilePath As String     ' : 待避ファイルのフルパス
@@ -939,8 +938,8 @@ ERROR_EXIT:
             ' Sorts oldest to newest by last write time. File.Copy keeps the source's modification
             ' time, so the last element is the newest stored generation.
             Array.Sort(aFiles, AddressOf CompareLastWriteTime)
-            Dim looplimit As Integer = aFiles.Count
-            If looplimit = 0 Then
+            Dim nFileCount As Integer = aFiles.Count
+            If nFileCount = 0 Then
                 IO.File.Copy(FilePath, BackupFolder + "\" + saveFilePath)
             Else
 
@@ -949,9 +948,9 @@ ERROR_EXIT:
                 ' BackupGen, the oldest copy is deleted. With BackupGen 10 and 10 copies, the new
                 ' copy makes 11 and the delete brings it back to 10. Only one copy is deleted per
                 ' pass.
-                If IO.File.GetLastWriteTime(aFiles(looplimit - 1)) < nLastModDate Then
+                If IO.File.GetLastWriteTime(aFiles(nFileCount - 1)) < nLastModDate Then
                     IO.File.Copy(FilePath, BackupFolder + "\" + saveFilePath)
-                    If looplimit >= BackupGen Then
+                    If nFileCount >= BackupGen Then
                         IO.File.Delete(aFiles(0))
                     End If
                 End If
@@ -1096,8 +1095,6 @@ ERROR_EXIT:
         Dim aFolders() As String = IO.Directory.GetDirectories(FolderPath)
         Dim n As Integer
         Dim s As String
-        Dim ext As String
-        Dim sfile As String
         ' Each subfolder is mirrored under the backup folder and processed first. Each file then
         ' gets its own folder, named after the file, that holds its generations. Docs\sub\a.txt
         ' ends up under <backup>\sub\a.txt\ as a_ plus the time stamp plus .txt.
@@ -1111,11 +1108,8 @@ ERROR_EXIT:
         Dim aFiles() As String = IO.Directory.GetFiles(FolderPath)
         For n = 0 To aFiles.Count - 1
             s = IO.Path.GetFileName(aFiles(n))
-            ext = IO.Path.GetExtension(aFiles(n))
-            sfile = IO.Path.GetFileNameWithoutExtension(aFiles(n)) + ext.Replace(".", "_")
             BackupFile(aFiles(n), BackupFolder + s, BackupGen)
         Next
-        Exit Sub
     End Sub
     ''' <summary>
     ''' Only folder entries are checked. Returns True when the new path appears as text inside a
