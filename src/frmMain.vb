@@ -33,11 +33,11 @@ Public Class frmMain
             MsgBox("試用版のためリストに登録できるファイルは1つに制限されています")
             Exit Sub
         End If
-        If IO.File.Exists(sFiles(0).ToString) Then
+        If IO.File.Exists(sFiles(0)) Then
             'ファイルのドロップがあった場合、lstItemにファイルパスを表示する
-            AddBackupItem(sFiles(0).ToString)
-        ElseIf IO.Directory.Exists(sFiles(0).ToString) Then
-            AddBackupFolder(sFiles(0).ToString)
+            AddBackupItem(sFiles(0))
+        ElseIf IO.Directory.Exists(sFiles(0)) Then
+            AddBackupFolder(sFiles(0))
         End If
     End Sub
     ''' <summary>
@@ -492,7 +492,7 @@ Public Class frmMain
             If g_bOpenSettingDlg Then
                 frmItemSettings.m_Title = ItemPath + " の設定"
                 frmItemSettings.m_BackupFolder = l_BackupFolder
-                frmItemSettings.m_CheckCycle = CInt(g_DefaultCheckCycle)
+                frmItemSettings.m_CheckCycle = g_DefaultCheckCycle
                 frmItemSettings.m_CheckCycleUnit = g_DefaultCheckCycleUnit
                 frmItemSettings.m_BackupGen = g_DefaultBackupGen
                 frmItemSettings.ShowDialog()
@@ -506,8 +506,8 @@ Public Class frmMain
             End If
             Dim l_aItem() As String = {ItemPath,
                               l_BackupFolder,
-                              CStr(l_sCheckCycle) + l_sCheckCycleUnit,
-                              CStr(l_nBackupGen),
+                              l_sCheckCycle + l_sCheckCycleUnit,
+                              l_nBackupGen,
                               System.DateTime.Now}
             Dim l_lviItem As New ListViewItem(l_aItem, 1)
             If AutoAdd Then
@@ -1026,7 +1026,7 @@ ERROR_EXIT:
             If g_bOpenSettingDlg Then
                 frmItemSettings.m_Title = FolderPath + " の設定"
                 frmItemSettings.m_BackupFolder = l_BackupFolder
-                frmItemSettings.m_CheckCycle = CInt(g_DefaultCheckCycle)
+                frmItemSettings.m_CheckCycle = g_DefaultCheckCycle
                 frmItemSettings.m_CheckCycleUnit = g_DefaultCheckCycleUnit
                 frmItemSettings.m_BackupGen = g_DefaultBackupGen
                 frmItemSettings.ShowDialog()
@@ -1049,8 +1049,8 @@ ERROR_EXIT:
             l_sExt = "Folder"
             Dim l_aItem() As String = {FolderPath,
                               l_BackupFolder,
-                              CStr(l_sCheckCycle) + l_sCheckCycleUnit,
-                              CStr(l_nBackupGen),
+                              l_sCheckCycle + l_sCheckCycleUnit,
+                              l_nBackupGen,
                               System.DateTime.Now}
             Dim l_lviItem As New ListViewItem(l_aItem, 1)
             Dim l_icoAppIcon As System.Drawing.Icon = Nothing
