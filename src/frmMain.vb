@@ -479,7 +479,7 @@ Public Class frmMain
             Dim l_fInfo As New SHFILEINFO()
             Dim l_sCheckCycle As String = g_DefaultCheckCycle
             Dim l_sCheckCycleUnit As String = g_DefaultCheckCycleUnit
-            Dim l_nBackupGen As String = g_DefaultBackupGen
+            Dim l_sBackupGen As String = g_DefaultBackupGen
             Dim l_icoAppIcon As System.Drawing.Icon = Nothing
             'バックアップ先を変数として持っておく
             If Mid(l_BackupFolder, l_BackupFolder.Length) <> "\" Then
@@ -501,13 +501,13 @@ Public Class frmMain
                     CheckBackupFolder(l_BackupFolder)
                     l_sCheckCycle = frmItemSettings.m_CheckCycle
                     l_sCheckCycleUnit = frmItemSettings.m_CheckCycleUnit
-                    l_nBackupGen = frmItemSettings.m_BackupGen
+                    l_sBackupGen = frmItemSettings.m_BackupGen
                 End If
             End If
             Dim l_aItem() As String = {ItemPath,
                               l_BackupFolder,
                               l_sCheckCycle + l_sCheckCycleUnit,
-                              l_nBackupGen,
+                              l_sBackupGen,
                               System.DateTime.Now}
             Dim l_lviItem As New ListViewItem(l_aItem, 1)
             If AutoAdd Then
@@ -1014,7 +1014,7 @@ ERROR_EXIT:
             Dim l_BackupFolder As String = g_DefaultBackupFolder
             Dim l_sCheckCycle As String = g_DefaultCheckCycle
             Dim l_sCheckCycleUnit As String = g_DefaultCheckCycleUnit
-            Dim l_nBackupGen As String = g_DefaultBackupGen
+            Dim l_sBackupGen As String = g_DefaultBackupGen
             'バックアップ先を変数として持っておく
             If Mid(l_BackupFolder, l_BackupFolder.Length) <> "\" Then
                 l_BackupFolder = l_BackupFolder + "\"
@@ -1035,7 +1035,7 @@ ERROR_EXIT:
                     CheckBackupFolder(l_BackupFolder)
                     l_sCheckCycle = frmItemSettings.m_CheckCycle
                     l_sCheckCycleUnit = frmItemSettings.m_CheckCycleUnit
-                    l_nBackupGen = frmItemSettings.m_BackupGen
+                    l_sBackupGen = frmItemSettings.m_BackupGen
                 End If
             End If
             ' バックアップ先が追加するフォルダの中にあると、バックアップが自分の出力をたどり続ける
@@ -1050,7 +1050,7 @@ ERROR_EXIT:
             Dim l_aItem() As String = {FolderPath,
                               l_BackupFolder,
                               l_sCheckCycle + l_sCheckCycleUnit,
-                              l_nBackupGen,
+                              l_sBackupGen,
                               System.DateTime.Now}
             Dim l_lviItem As New ListViewItem(l_aItem, 1)
             Dim l_icoAppIcon As System.Drawing.Icon = Nothing
