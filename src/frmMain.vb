@@ -724,19 +724,19 @@ Public Class frmMain
             End If
             If g_bPowerpointInstalled Then
                 Dim objPpt As Object
-                Dim objPresentations As Object
+                Dim objPresentation As Object
                 objPpt = GetObject(, "PowerPoint.Application")
                 If Err.Number <> 0 Then
                     Err.Clear()
                 Else
-                    For Each objPresentations In objPpt.Presentations
-                        If Not IsExistItemInList(objPresentations.FullName) And IO.File.Exists(objPresentations.FullName) Then
+                    For Each objPresentation In objPpt.Presentations
+                        If Not IsExistItemInList(objPresentation.FullName) And IO.File.Exists(objPresentation.FullName) Then
                             If Not (g_bTryMode And lstItem.Items.Count >= 1) Then
-                                AddBackupItem(objPresentations.FullName, True, g_bAutoDeleteExcel, "PowerPoint")
+                                AddBackupItem(objPresentation.FullName, True, g_bAutoDeleteExcel, "PowerPoint")
                             End If
                         End If
                     Next
-                    objPresentations = Nothing
+                    objPresentation = Nothing
                 End If
                 objPpt = Nothing
             End If
@@ -817,17 +817,17 @@ Public Class frmMain
                 ElseIf g_aApplication(i).ToString = "PowerPoint" Then
                     If g_bPowerpointInstalled Then
                         Dim objPpt As Object = GetObject(, "PowerPoint.Application")
-                        Dim objPresentations As Object
+                        Dim objPresentation As Object
                         If Err.Number <> 0 Then
                             Err.Clear()
                         Else
-                            For Each objPresentations In objPpt.Presentations
-                                If StrComp(lstItem.Items(i).Text, objPresentations.FullName) = 0 Then
+                            For Each objPresentation In objPpt.Presentations
+                                If StrComp(lstItem.Items(i).Text, objPresentation.FullName) = 0 Then
                                     bNotExist = False
                                     Exit For
                                 End If
                             Next
-                            objPresentations = Nothing
+                            objPresentation = Nothing
                         End If
                         objPpt = Nothing
                     End If
